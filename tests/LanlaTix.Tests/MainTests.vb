@@ -49,10 +49,7 @@ Public Class MainTests
     ' Lets the window manager carry out a window state change and Mono read it back.
     Private Shared Sub Settle()
         Dim watch = Stopwatch.StartNew()
-        Do While watch.ElapsedMilliseconds < 300
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        WaitFor(Function() watch.ElapsedMilliseconds >= 300)
     End Sub
 
     Private Shared Sub CallHidden(target As Object, declaredBy As Type, name As String, argument As Object)
@@ -209,6 +206,7 @@ Public Class MainTests
         Dim help As FormHelp = Nothing
         Dim helpBounds As Rectangle
         Dim ticks = 0
+        Dim leftOpen = False
         Dim closer As New Timer With {.Interval = 100}
         AddHandler closer.Tick, Sub()
                                     ticks += 1
@@ -218,8 +216,8 @@ Public Class MainTests
                                         help = shown
                                         helpBounds = shown.Bounds
                                         shown.But_Close.PerformClick()
-                                    ElseIf ticks > 50 Then
-                                        ticks = -1000
+                                    ElseIf ticks > 50 AndAlso Not leftOpen Then
+                                        leftOpen = True
                                         shown.Dispose()
                                     End If
                                 End Sub
@@ -227,7 +225,7 @@ Public Class MainTests
         f.But_HELP.PerformClick()
         closer.Dispose()
         Assert.NotNull(help)
-        Assert.True(ticks >= 0, "the close button left the dialog open")
+        Assert.False(leftOpen, "the close button left the dialog open")
         Assert.InRange(helpBounds.Left + helpBounds.Width \ 2 - (f.Left + f.Width \ 2), -1, 1)
         Assert.InRange(helpBounds.Top + helpBounds.Height \ 2 - (f.Top + f.Height \ 2), -1, 1)
         Assert.Contains("WSJT-X", help.LabelHelp.Text)
