@@ -205,7 +205,12 @@ Public Class Main
 
     Private Sub But_Stop_Click(sender As Object, e As EventArgs) Handles But_Stop.Click
         Timer1.Stop()
+        ' The next tick no longer comes to clear a display requirement it set, so clear it here.
+        SetThreadExecutionState(ES_CONTINUOUS)
         Label2.Text = "監視停止"
+
+        But_Start.BackColor = Color.FromArgb(192, 255, 192)
+        But_Start.Text = "開　始"
 
         ' 停止時は表示
         DispVisible = True

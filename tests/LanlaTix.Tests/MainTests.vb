@@ -60,6 +60,13 @@ Public Class MainTests
         Return icon.ToBitmap().GetPixel(16, 16).ToArgb()
     End Function
 
+    ' A copy of sleep named jtdx, which Timer1_Tick finds by that name.
+    Private Shared Function StartTarget() As Process
+        Dim exe = Path.Combine(Path.GetTempPath(), "jtdx")
+        File.Copy("/bin/sleep", exe, True)
+        Return Process.Start(exe, "60")
+    End Function
+
     Private Shared Function MenuTexts(f As Main) As String()
         Return f.NotifyIcon1.ContextMenuStrip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text).ToArray()
     End Function
@@ -100,9 +107,7 @@ Public Class MainTests
 
     <Fact>
     Public Sub Tick_KeepsDisplayOnOnlyWhileACheckedTargetRuns()
-        Dim exe = Path.Combine(Path.GetTempPath(), "jtdx")
-        File.Copy("/bin/sleep", exe, True)
-        Dim target = Process.Start(exe, "60")
+        Dim target = StartTarget()
         Try
             Dim f = OpenMain()
             f.Check_Jtdx.Checked = True
@@ -129,15 +134,23 @@ Public Class MainTests
     End Sub
 
     <Fact>
-    Public Sub StopButton_StopsTimerAndShowsWindow()
-        Dim f = OpenMain()
-        f.But_Start.PerformClick()
-        Settle()
-        f.But_Stop.PerformClick()
-        Assert.False(f.Timer1.Enabled)
-        Assert.Equal("監視停止", f.Label2.Text)
-        Settle()
-        Assert.Equal(FormWindowState.Normal, f.WindowState)
+    Public Sub StopButton_StopsTimerClearsDisplayAndShowsWindow()
+        Dim target = StartTarget()
+        Try
+            Dim f = OpenMain()
+            f.Check_Jtdx.Checked = True
+            f.NumericUpDown1.Value = 1
+            f.But_Start.PerformClick()
+            Assert.True(WaitFor(Function() f.Label2.Text = Running))
+            f.But_Stop.PerformClick()
+            Assert.False(f.Timer1.Enabled)
+            Assert.Equal("監視停止", f.Label2.Text)
+            Assert.Equal(ES_CONTINUOUS, SetThreadExecutionState(ES_CONTINUOUS))
+            Settle()
+            Assert.Equal(FormWindowState.Normal, f.WindowState)
+        Finally
+            target.Kill()
+        End Try
     End Sub
 
     <Fact>
