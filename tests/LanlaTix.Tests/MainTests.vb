@@ -95,6 +95,11 @@ Public Class MainTests
     <Fact>
     Public Sub StartButton_RunsTimerAtIntervalAndMinimizes()
         Dim f = OpenMain()
+        f.NumericUpDown1.Value = 1
+        f.NumericUpDown1.DownButton()
+        f.But_Start.PerformClick()
+        Assert.Equal(1000, f.Timer1.Interval)
+
         f.NumericUpDown1.Value = 3
         f.But_Start.PerformClick()
         Assert.True(f.Timer1.Enabled)
