@@ -67,6 +67,16 @@ Public Class MainTests
         Return Process.Start(exe, "60")
     End Function
 
+    ' Opens the window and starts monitoring jtdx each second, until a tick sees the target running.
+    Private Function MonitorRunningTarget() As Main
+        Dim f = OpenMain()
+        f.Check_Jtdx.Checked = True
+        f.NumericUpDown1.Value = 1
+        f.But_Start.PerformClick()
+        Assert.True(WaitFor(Function() f.Label2.Text = Running))
+        Return f
+    End Function
+
     Private Shared Function MenuTexts(f As Main) As String()
         Return f.NotifyIcon1.ContextMenuStrip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text).ToArray()
     End Function
@@ -114,11 +124,7 @@ Public Class MainTests
     Public Sub Tick_KeepsDisplayOnOnlyWhileACheckedTargetRuns()
         Dim target = StartTarget()
         Try
-            Dim f = OpenMain()
-            f.Check_Jtdx.Checked = True
-            f.NumericUpDown1.Value = 1
-            f.But_Start.PerformClick()
-            Assert.True(WaitFor(Function() f.Label2.Text = Running))
+            Dim f = MonitorRunningTarget()
             Assert.Equal(ES_CONTINUOUS Or ES_DISPLAY_REQUIRED, SetThreadExecutionState(ES_CONTINUOUS Or ES_DISPLAY_REQUIRED))
             Assert.Equal(Pixel(New Icon("LanlaTix.ico")), Pixel(f.NotifyIcon1.Icon))
 
@@ -142,11 +148,7 @@ Public Class MainTests
     Public Sub StopButton_StopsTimerClearsDisplayAndShowsWindow()
         Dim target = StartTarget()
         Try
-            Dim f = OpenMain()
-            f.Check_Jtdx.Checked = True
-            f.NumericUpDown1.Value = 1
-            f.But_Start.PerformClick()
-            Assert.True(WaitFor(Function() f.Label2.Text = Running))
+            Dim f = MonitorRunningTarget()
             f.But_Stop.PerformClick()
             Assert.False(f.Timer1.Enabled)
             Assert.Equal("監視停止", f.Label2.Text)
