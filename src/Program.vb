@@ -28,11 +28,11 @@ Module Program
     Private Function FindWindowByTitle(ByVal title As String) As IntPtr
         Dim result As IntPtr = IntPtr.Zero
         EnumWindows(Function(hWnd As IntPtr, lParam As IntPtr) As Boolean
-                        Dim classNameStr As New System.Text.StringBuilder(256)
-                        GetWindowText(hWnd, classNameStr, classNameStr.Capacity)
+                        Dim windowText As New System.Text.StringBuilder(256)
+                        GetWindowText(hWnd, windowText, windowText.Capacity)
                         ' The match is exact and case-sensitive, and the first matching
                         ' top-level window wins, even one from an unrelated process.
-                        If classNameStr.Length > 0 AndAlso classNameStr.ToString() = title Then
+                        If windowText.Length > 0 AndAlso windowText.ToString() = title Then
                             result = hWnd
                             Return False ' stop enumeration
                         End If
@@ -49,9 +49,9 @@ Module Program
         Dim Mutex As New Threading.Mutex(True, "LanlaTix_Mutex", CreatedNew)
         If Not CreatedNew Then
             Try
-                Dim form = FindWindowByTitle("LanlaTix")
-                If form <> IntPtr.Zero Then
-                    PostMessage(form, WM_RESTORE, IntPtr.Zero, IntPtr.Zero)
+                Dim hWnd = FindWindowByTitle("LanlaTix")
+                If hWnd <> IntPtr.Zero Then
+                    PostMessage(hWnd, WM_RESTORE, IntPtr.Zero, IntPtr.Zero)
                 End If
             Catch
             End Try
